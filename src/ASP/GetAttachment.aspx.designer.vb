@@ -1,0 +1,13 @@
+Namespace ASP
+Partial Public Class mondo_lang_sys_forms_mai_getattachment_aspx
+
+    '''<summary>
+    '''Form1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents Form1 As Global.System.Web.UI.HtmlControls.HtmlForm
+End Class
+End Namespace
