@@ -4,7 +4,7 @@ Imports System.Web.UI.WebControls
 
 Namespace ASP
 Public Class mondo_lang_sys_forms_mai_addrecipients_aspx
-    Inherits MailEnable.Clients.WebMail.Mondo.AddRecipients
+    Inherits CylaTia.Clients.WebMail.Mondo.AddRecipients
     Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean

@@ -2,7 +2,7 @@ Imports System.Web.Security
 
 Namespace ASP
 Partial Class mondo_lang_sys_forms_mai_getcontent_aspx
-        Inherits MailEnable.Clients.WebMail.Mondo.GetContent
+        Inherits CylaTia.Clients.WebMail.Mondo.GetContent
         Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean

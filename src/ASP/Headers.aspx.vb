@@ -3,7 +3,7 @@ Imports System.Web.UI.HtmlControls
 
 Namespace ASP
 Public Class mondo_lang_sys_forms_mai_headers_aspx
-    Inherits MailEnable.Clients.WebMail.Mondo.Headers
+    Inherits CylaTia.Clients.WebMail.Mondo.Headers
     Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
@@ -150,9 +150,9 @@ Public Class mondo_lang_sys_forms_mai_headers_aspx
             __w.Write(""">" & vbCrLf & vbTab & vbTab)
         End If
         Me.WriteUTF8ResourceString(__w, 144468, 1646, True)
-        __w.Write(System.Web.HttpUtility.JavaScriptStringEncode(ParseRequestArgument("CloseWindow", MailEnable.SessionValidation.ArgumentShape.Any, "")))
+        __w.Write(System.Web.HttpUtility.JavaScriptStringEncode(ParseRequestArgument("CloseWindow", CylaTia.SessionValidation.ArgumentShape.Any, "")))
         __w.Write("';" & vbCrLf & vbTab & vbTab & "        if (closeWindow == '1') {" & vbCrLf & vbTab & vbTab & "            self.close();" & vbCrLf & vbTab & vbTab & "        }" & vbCrLf & vbTab & vbTab & "        else {" & vbCrLf & vbTab & vbTab & "            var sURL = '")
-        __w.Write("read.aspx?ID=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("ID", MailEnable.SessionValidation.ArgumentShape.Any, ""))) & "&Folder=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("Folder", MailEnable.SessionValidation.ArgumentShape.Any, ""))) & "&Page=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("Page", MailEnable.SessionValidation.ArgumentShape.Any, ""))) & "&NewWindow=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("NewWindow", MailEnable.SessionValidation.ArgumentShape.Any, ""))) & "&URI=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("URI", MailEnable.SessionValidation.ArgumentShape.Any, ""))) & "&ME_SID=" & Me.Session("ME_SID") & "&ME_VALIDATIONTOKEN=" & Me.Session("ME_VALIDATIONTOKEN"))
+        __w.Write("read.aspx?ID=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("ID", CylaTia.SessionValidation.ArgumentShape.Any, ""))) & "&Folder=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("Folder", CylaTia.SessionValidation.ArgumentShape.Any, ""))) & "&Page=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("Page", CylaTia.SessionValidation.ArgumentShape.Any, ""))) & "&NewWindow=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("NewWindow", CylaTia.SessionValidation.ArgumentShape.Any, ""))) & "&URI=" & EscapeJS(Me.Server.UrlEncode(ParseRequestArgument("URI", CylaTia.SessionValidation.ArgumentShape.Any, ""))) & "&ME_SID=" & Me.Session("ME_SID") & "&ME_VALIDATIONTOKEN=" & Me.Session("ME_VALIDATIONTOKEN"))
         Me.WriteUTF8ResourceString(__w, 146114, 334, True)
         parameterContainer.Controls(3).RenderControl(__w)
         __w.Write(vbCrLf & vbTab & "</body>" & vbCrLf & "</html>" & vbCrLf)

@@ -1,5 +1,5 @@
-Namespace ASP
-Partial Public Class mondo_lang_sys_forms_mai_msgbody_aspx
+Namespace CylaTia.Clients.WebMail.Mondo
+Partial Public Class MsgBody
 
     '''<summary>
     '''liWindowTitle control.

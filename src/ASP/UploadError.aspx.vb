@@ -2,7 +2,7 @@ Imports System.Web.UI
 
 Namespace ASP
 Public Class mondo_lang_sys_forms_mai_uploaderror_aspx
-    Inherits MailEnable.Clients.WebMail.Mondo.UploadError
+    Inherits CylaTia.Clients.WebMail.Mondo.UploadError
     Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean

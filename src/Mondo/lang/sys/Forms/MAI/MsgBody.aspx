@@ -49,7 +49,7 @@
 
             // Notify the client image blocking status.
             if (parent.OnMsgIFrameImageBlocking) {
-                parent.OnMsgIFrameImageBlocking(<%=mbBlockImages.ToString.ToLowerInvariant %>;
+                parent.OnMsgIFrameImageBlocking(<%=mbBlockImages.ToString.ToLowerInvariant %>);
 	
                 } else {
                     alert('no taw');

@@ -1,0 +1,28 @@
+Namespace ASP
+Public Class mondo_lang_controls_uscpageborder_start_ascx
+    Inherits CylaTia.Clients.WebMail.Mondo.uscPageBorderStart
+
+    <System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+    Public Sub New()
+        MyBase.New()
+        Me.AppRelativeVirtualPath = "~/Mondo/lang/Controls/uscpageborder_start.ascx"
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+    Private Sub __BuildControlTree(ByVal __ctrl As mondo_lang_controls_uscpageborder_start_ascx)
+        __ctrl.SetRenderMethodDelegate(New System.Web.UI.RenderMethod(AddressOf Me.__Render__control1))
+    End Sub
+
+    Private Sub __Render__control1(ByVal __w As System.Web.UI.HtmlTextWriter, ByVal parameterContainer As System.Web.UI.Control)
+        __w.Write(vbCrLf & "<div class=""page_border"">" & vbCrLf & "    <div class=""page_border_header"" style=""text-align:")
+        __w.Write(HeaderAlign)
+        __w.Write(""">" & vbCrLf)
+    End Sub
+
+    <System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+    Protected Overrides Sub FrameworkInitialize()
+        MyBase.FrameworkInitialize()
+        Me.__BuildControlTree(Me)
+    End Sub
+End Class
+End Namespace
