@@ -20,6 +20,8 @@ sed "s|@PORT@|$port|g; s|@FCGI_PORT@|$fcgi_port|g; s|@RUN@|$run|g" "$top/host/ng
 export MONO_IOMAP=all
 fastcgi-mono-server4 /applications=/:"$top/src" /socket=tcp:127.0.0.1:$fcgi_port > "$run/fastcgi.log" 2>&1 &
 fcgi=$!
-trap 'kill $fcgi 2>/dev/null; rm -rf "$run"' EXIT INT TERM
+nginx -c "$run/nginx.conf" -p "$run" &
+web=$!
+trap 'kill $fcgi $web 2>/dev/null; rm -rf "$run"; exit' EXIT INT TERM
 echo "site: http://127.0.0.1:$port/  sign in: http://127.0.0.1:$port/Login.aspx?Mailbox=<mailbox>&Postoffice=<postoffice>"
-nginx -c "$run/nginx.conf" -p "$run"
+wait
