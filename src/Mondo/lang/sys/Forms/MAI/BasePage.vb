@@ -176,7 +176,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
 
         ''' <summary>Name and address of each one, HTML-encoded, separated by the separator.</summary>
         Protected Function FormatAddresses(ByVal list As InternetAddressList, Optional ByVal separator As String = "; ") As String
-            Return String.Join(separator, list.Select(Function(a) Server.HtmlEncode(a.ToString())))
+            Return String.Join(separator, list.Select(Function(a) Server.HtmlEncode(If(TypeOf a Is MailboxAddress AndAlso Not String.IsNullOrEmpty(a.Name), a.Name & " <" & CType(a, MailboxAddress).Address & ">", a.ToString()))))
         End Function
 
         Protected Shared Function AttachmentsOf(ByVal message As MimeMessage) As List(Of MimePart)
