@@ -10,6 +10,7 @@ fcgi_port=$((port + 1000))
 pickup=${PICKUP_DIR:-$store/Pickup}
 mkdir -p "$pickup"
 run=$(mktemp -d)
+chmod 755 "$run"  # nginx workers write request bodies here
 cat > "$top/src/local.config" <<CONF
 <appSettings>
   <add key="MailRoot" value="$store" />

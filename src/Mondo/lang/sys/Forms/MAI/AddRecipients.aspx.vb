@@ -30,10 +30,10 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 Next
                 Context.Items("AddRecipients.Added") = added
                 Context.Items("AddRecipients.Failed") = failed
-                Server.Transfer("AddRecipientsResult.aspx", False)
+                Server.Transfer("AddRecipientsResult.aspx", True)
             End If
             For Each recipient As MailboxAddress In unknown
-                phEntries.Controls.Add(New LiteralControl("<table class=""addToContacts_table"" border=""0"" cellspacing=""0"" cellpadding=""0""><tr><td class=""addToContacts_tickbox""><input type=""checkbox"" name=""chkAddRecipient"" value=""" & Server.HtmlEncode(recipient.Address) & """ /></td><td class=""addToContacts_noWidth"">" & Server.HtmlEncode(recipient.ToString()) & "</td></tr></table>"))
+                phEntries.Controls.Add(New LiteralControl("<table class=""addToContacts_table"" border=""0"" cellspacing=""0"" cellpadding=""0""><tr><td class=""addToContacts_tickbox""><input type=""checkbox"" name=""chkAddRecipient"" value=""" & Server.HtmlEncode(recipient.Address) & """ /></td><td class=""addToContacts_noWidth"">" & FormatAddresses(New InternetAddressList({recipient})) & "</td></tr></table>"))
             Next
         End Sub
     End Class
