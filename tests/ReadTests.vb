@@ -123,6 +123,7 @@ Public Class ReadTests
         Dim id As String = Site.Put("Inbox", Rich)
         Dim page As String = Client.Get("ListAttachments.aspx?Mode=Read&ID=" & id & "&Folder=/Inbox").Body
         Assert.Contains("strURL = 'ListAttachments.aspx?O=Read';", page)
+        Assert.Contains("<iframe id=""TR_ListAttachment"" name=""TR_ListAttachment""", page)
         Assert.Contains("GetAttachment.aspx?MessageID=" & id & "&Folder=%2fInbox&All=1", page)
         Dim list As String = Regex.Unescape(Client.Get("ListAttachments.aspx?O=Read&Folder=%2fInbox&Message=" & id).Body)
         Assert.Contains("<a href=""GetAttachment.aspx?MessageID=" & id & "&amp;Folder=%2fInbox&amp;Attachment=pic.png"" target=""_blank"">pic.png</a></div><div class=""type"">image/png</div><div class=""size"">1 KB</div>", list)

@@ -29,6 +29,22 @@ Namespace CylaTia.Clients.WebMail.Mondo
             End Get
         End Property
 
+        Protected ReadOnly Property gDownloadAllEnabled() As Boolean
+            Get
+                Return CBool(AppSetting("DownloadAllEnabled", "True"))
+            End Get
+        End Property
+
+        Protected ReadOnly Property gFileStoreEnabled() As Boolean
+            Get
+                Return CBool(AppSetting("FileStoreEnabled", "False"))
+            End Get
+        End Property
+
+        Protected Function GetMaximumUploadSize() As Integer
+            Return CInt(AppSetting("MaxUploadSizeKB", "10240"))
+        End Function
+
         Public ReadOnly Property sCharset() As String
             Get
                 Return "utf-8"
@@ -94,6 +110,17 @@ Namespace CylaTia.Clients.WebMail.Mondo
 
         Public Function GetVirtualApplicationPath() As String
             Return Request.ApplicationPath.TrimEnd("/"c) & "/"
+        End Function
+
+        ''' <summary>BlockImages=1/0, else the BlockImages setting.</summary>
+        Protected Function BlockImagesArgument() As Boolean
+            Return ParseRequestArgument("BlockImages", ArgumentShape.State, If(CBool(AppSetting("BlockImages", "True")), "1", "0")) = "1"
+        End Function
+
+        ''' <summary>"URI=<uri>&" when the URI argument is given, else "".</summary>
+        Protected Function URIArgument() As String
+            Dim uri As String = ParseRequestArgument("URI", ArgumentShape.None, "")
+            Return If(uri = "", "", "URI=" & Server.UrlEncode(uri) & "&")
         End Function
 
         ' ---- the mail store ----
@@ -166,6 +193,12 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 builder.Attachments.Add(file)
             Next
             message.Body = builder.ToMessageBody()
+        End Sub
+
+        ''' <summary>Keeps the draft's text with these files and saves it under its ID.</summary>
+        Protected Sub SaveDraftFiles(ByVal id As String, ByVal draft As MimeMessage, ByVal files As IEnumerable(Of MimePart))
+            SetBody(draft, If(draft.HtmlBody, If(draft.TextBody, "")), draft.HtmlBody IsNot Nothing, files)
+            SaveMessage(draft, DraftsFolder, id)
         End Sub
 
         Protected Function HasContact(ByVal email As String) As Boolean

@@ -88,7 +88,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Dim folder As String = ParseRequestArgument("Folder", ArgumentShape.Any, "/Inbox")
             WindowContext = EscapeJS(ParseRequestArgument("WindowContext", ArgumentShape.None, ""))
             Dim replying As Boolean = mode = "Reply" OrElse mode = "ReplyAll" OrElse mode = "Forward"
-            MessageID = If(id = "" OrElse replying, ParseRequestArgument("MessageID", ArgumentShape.Any, NewMessageID()), id)
+            MessageID = If(id = "" OrElse replying, NewMessageID(), id)
             ddlMsgFrom.Items.Clear()
             ddlMsgFrom.Items.Add(MailboxEmail())
             If ddlPriority.Items.Count = 0 Then
@@ -192,10 +192,6 @@ Namespace CylaTia.Clients.WebMail.Mondo
 
         Protected Function GetMessageID() As String
             Return EscapeJS(MessageID)
-        End Function
-
-        Protected Function GetMaximumUploadSize() As Integer
-            Return CInt(AppSetting("MaxUploadSizeKB", "10240"))
         End Function
 
         ''' <summary>The JS variables the editor needs, declared when bDeclare is True.</summary>

@@ -7,7 +7,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Dim id As String = ParseRequestArgument("MessageID", ArgumentShape.Any, "")
             Dim folder As String = ParseRequestArgument("Folder", ArgumentShape.Any, "/Inbox")
             Dim files As List(Of MimePart) = AttachmentsOf(LoadMessage(id, folder))
-            Dim all As Boolean = ParseRequestArgument("All", ArgumentShape.State, "") = "1" AndAlso CBool(AppSetting("DownloadAllEnabled", "True"))
+            Dim all As Boolean = ParseRequestArgument("All", ArgumentShape.State, "") = "1" AndAlso gDownloadAllEnabled
             If Not all Then files = files.Where(Function(p) p.FileName = ParseRequestArgument("Attachment", ArgumentShape.Any, "")).Take(1).ToList()
             Response.Clear()
             If files.Count = 0 Then

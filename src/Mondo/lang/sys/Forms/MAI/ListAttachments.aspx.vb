@@ -15,18 +15,6 @@ Namespace CylaTia.Clients.WebMail.Mondo
             End Get
         End Property
 
-        Protected ReadOnly Property gDownloadAllEnabled() As Boolean
-            Get
-                Return CBool(AppSetting("DownloadAllEnabled", "True"))
-            End Get
-        End Property
-
-        Protected ReadOnly Property gFileStoreEnabled() As Boolean
-            Get
-                Return CBool(AppSetting("FileStoreEnabled", "False"))
-            End Get
-        End Property
-
         Private Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
             gPageMode = If(ParseRequestArgument("Mode", ArgumentShape.State, "") = "Read", "Read", "Compose")
             gSource = ParseRequestArgument("Source", ArgumentShape.Any, "")
@@ -36,13 +24,12 @@ Namespace CylaTia.Clients.WebMail.Mondo
             If command = "REMOVE-ATTACHMENT" Then
                 Dim draft As MimeMessage = LoadDraft(gMessageID)
                 Dim name As String = ParseRequestArgument("Attachment", ArgumentShape.Any, "")
-                SetBody(draft, If(draft.HtmlBody, If(draft.TextBody, "")), draft.HtmlBody IsNot Nothing, AttachmentsOf(draft).Where(Function(p) p.FileName <> name))
-                SaveMessage(draft, DraftsFolder, gMessageID)
+                SaveDraftFiles(gMessageID, draft, AttachmentsOf(draft).Where(Function(p) p.FileName <> name))
                 AnswerAndEnd("application/json", "[""" & EscapeJS(command) & """,""" & EscapeJS(name) & """,""OK"",""""]")
             End If
             Dim listMode As String = ParseRequestArgument("O", ArgumentShape.State, "")
             If listMode <> "" Then AnswerAndEnd("text/html", ListPage(listMode))
-            If gPageMode <> "Read" Then lblMaxSize.Text = Server.HtmlEncode(AppSetting("MaxUploadSizeKB", "10240") & " KB")
+            If gPageMode <> "Read" Then lblMaxSize.Text = GetMaximumUploadSize() & " KB"
         End Sub
 
         Private Sub AnswerAndEnd(ByVal contentType As String, ByVal text As String)

@@ -29,7 +29,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Dim id As String = ParseRequestArgument("ID", ArgumentShape.Any, "")
             Dim folder As String = ParseRequestArgument("Folder", ArgumentShape.Any, "/Inbox")
             Dim charset As String = ParseRequestArgument("Charset", ArgumentShape.Any, "")
-            mbBlockImages = ParseRequestArgument("BlockImages", ArgumentShape.State, If(CBool(AppSetting("BlockImages", "True")), "1", "0")) = "1"
+            mbBlockImages = BlockImagesArgument()
             Dim message As MimeMessage = LoadMessage(id, folder, charset)
             liWindowTitle.Text = Server.HtmlEncode(If(message.Subject, ""))
             Body = MessageBodyHtml(message, id, folder, mbBlockImages, charset)

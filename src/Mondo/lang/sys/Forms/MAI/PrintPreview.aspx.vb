@@ -25,9 +25,8 @@ Namespace CylaTia.Clients.WebMail.Mondo
         Private Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
             Dim id As String = ParseRequestArgument("ID", ArgumentShape.None, "")
             RelativeFolderPath = ParseRequestArgument("Folder", ArgumentShape.None, "/Inbox")
-            Dim uri As String = ParseRequestArgument("URI", ArgumentShape.None, "")
-            gURI = If(uri = "", "", "URI=" & Server.UrlEncode(uri) & "&")
-            mbBlockImages = ParseRequestArgument("BlockImages", ArgumentShape.State, If(CBool(AppSetting("BlockImages", "True")), "1", "0")) = "1"
+            gURI = URIArgument()
+            mbBlockImages = BlockImagesArgument()
             Dim message As MimeMessage = LoadMessage(id, RelativeFolderPath)
             sFromAlias = FormatAddresses(message.From, vbTab)
             Received = message.Date.LocalDateTime.ToString()

@@ -48,10 +48,9 @@ Namespace CylaTia.Clients.WebMail.Mondo
             RelativeFolderPath = ParseRequestArgument("Folder", ArgumentShape.Any, "/Inbox")
             Session("RelativeFolderPath") = RelativeFolderPath
             gPage = ParseRequestArgument("Page", ArgumentShape.State, "")
-            Dim uri As String = ParseRequestArgument("URI", ArgumentShape.None, "")
-            gURI = If(uri = "", "", "URI=" & Server.UrlEncode(uri) & "&")
+            gURI = URIArgument()
             bIsNewWindow = ParseRequestArgument("NewWindow", ArgumentShape.State, "") = "1"
-            mbBlockImages = ParseRequestArgument("BlockImages", ArgumentShape.State, If(CBool(AppSetting("BlockImages", "True")), "1", "0")) = "1"
+            mbBlockImages = BlockImagesArgument()
             If IsPostBack Then
                 If hCurMsgID.Value <> "" Then MessageID = hCurMsgID.Value
                 mCharset = dlCharSet.SelectedValue

@@ -12,16 +12,10 @@ Namespace CylaTia.Clients.WebMail.Mondo
         Protected WithEvents FileSource As HtmlInputHidden
         Protected WithEvents frmUpload As HtmlForm
 
-        Protected ReadOnly Property gFileStoreEnabled() As Boolean
-            Get
-                Return CBool(AppSetting("FileStoreEnabled", "False"))
-            End Get
-        End Property
-
         Private Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
             Dim posted As HttpPostedFile = Request.Files("FileUploader")
             If posted Is Nothing OrElse posted.FileName = "" Then Return
-            If posted.ContentLength > CLng(AppSetting("MaxUploadSizeKB", "10240")) * 1024 Then
+            If posted.ContentLength > CLng(GetMaximumUploadSize()) * 1024 Then
                 Response.Redirect("UploadError.aspx", True)
             End If
             Dim id As String = ParseRequestArgument("ID", ArgumentShape.Any, "")
@@ -31,8 +25,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 .ContentDisposition = New ContentDisposition(ContentDisposition.Attachment),
                 .ContentTransferEncoding = ContentEncoding.Base64,
                 .FileName = Path.GetFileName(posted.FileName)}
-            SetBody(draft, If(draft.HtmlBody, If(draft.TextBody, "")), draft.HtmlBody IsNot Nothing, AttachmentsOf(draft).Where(Function(p) p.FileName <> file.FileName).Concat({file}))
-            SaveMessage(draft, DraftsFolder, id)
+            SaveDraftFiles(id, draft, AttachmentsOf(draft).Where(Function(p) p.FileName <> file.FileName).Concat({file}))
             AttachmentName.Value = file.FileName
         End Sub
     End Class
