@@ -101,7 +101,7 @@ function use_response(response, addinfo)
 		</script>
 	</head>
 	<body onload="window_OnLoad()">
-	    <iframe id="TR_ListAttachmentText" name="TR_ListAttachmentText" style="display: none"></iframe>
+	    <iframe id="TR_ListAttachmentText" style="display: none"></iframe>
 	    <iframe id="TR_ListAttachment" name="TR_ListAttachment" style="display: none"></iframe>
 		
 	  <div id="mainScreen">
