@@ -6,11 +6,9 @@ Namespace CylaTia.Clients.WebMail.Mondo
 
         Private Shared ReadOnly Languages As New ConcurrentDictionary(Of String, Dictionary(Of String, String))
 
-        ''' <summary>Every token of the language's file (English when it has none).</summary>
+        ''' <summary>Every token of the language's file (English when it has none), read once per language.</summary>
         Public Function Tokens() As Dictionary(Of String, String)
-            Dim lang As String = If(CStr(Session("lang")), "en")
-            If Not File.Exists(TokenFile(lang)) Then lang = "en"
-            Return Languages.GetOrAdd(lang, Function(l) File.ReadAllLines(TokenFile(l)).Where(Function(line) line.Contains("]=")).ToDictionary(Function(line) line.Substring(0, line.IndexOf("]=") + 1), Function(line) line.Substring(line.IndexOf("]=") + 2)))
+            Return Languages.GetOrAdd(If(CStr(Session("lang")), "en"), Function(l) File.ReadAllLines(TokenFile(If(File.Exists(TokenFile(l)), l, "en"))).Where(Function(line) line.Contains("]=")).ToDictionary(Function(line) line.Substring(0, line.IndexOf("]=") + 1), Function(line) line.Substring(line.IndexOf("]=") + 2)))
         End Function
 
         Private Function TokenFile(ByVal lang As String) As String

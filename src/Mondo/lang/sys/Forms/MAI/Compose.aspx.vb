@@ -127,11 +127,9 @@ Namespace CylaTia.Clients.WebMail.Mondo
             FrmMsgTo = txtMsgTo.Text
             litWindowTitle.Text = Server.HtmlEncode(If(txtMsgSubject.Text = "", uscToken.GetText("[ME_TXT-ComposeNewMsg]", False), txtMsgSubject.Text))
             ddlAttachments.Items.Clear()
-            If File.Exists(MessagePath(MessageID, DraftsFolder)) Then
-                For Each part As MimePart In AttachmentsOf(LoadDraft(MessageID))
-                    ddlAttachments.Items.Add(part.FileName)
-                Next
-            End If
+            For Each part As MimePart In AttachmentsOf(LoadDraft(MessageID))
+                ddlAttachments.Items.Add(part.FileName)
+            Next
         End Sub
 
         ''' <summary>Recipients, subject, quoted text and (forwarding) the files of the message answered.</summary>
