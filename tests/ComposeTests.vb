@@ -78,6 +78,9 @@ Public Class ComposeTests
         Assert.Contains("Subject: Plans" & vbLf & vbLf & "> Shall we meet?", Field(page, "txtMsgBody").Replace(vbCrLf, vbLf))
         Dim again As String = Site.Put("Inbox", Original.Replace("Subject: Plans", "Subject: Re: Plans"))
         Assert.Equal("Re: Plans", Field(Client.Get("Compose.aspx?Mode=Reply&ID=" & again & "&Folder=/Inbox").Body, "txtMsgSubject"))
+        ' an HTML-only message is quoted as its text, line by line
+        Dim html As String = Site.Put("Inbox", Original.Replace("Content-Type: text/plain" & vbLf & vbLf & "Shall we meet?", "Content-Type: text/html" & vbLf & vbLf & "<html><head><style>p { margin: 0 }</style></head><body><p>Tom &amp; Jerry</p><p>Shall we<br>meet?</p></body></html>"))
+        Assert.EndsWith("Subject: Plans" & vbLf & vbLf & "> Tom & Jerry" & vbLf & "> Shall we" & vbLf & "> meet?" & vbLf & ">", Field(Client.Get("Compose.aspx?Mode=Reply&ID=" & html & "&Folder=/Inbox").Body, "txtMsgBody").Replace(vbCrLf, vbLf).TrimEnd())
     End Sub
 
     <Fact>
@@ -119,16 +122,17 @@ Public Class ComposeTests
     <Fact>
     Public Sub DraftFilesAreListedAndRemoved()
         Dim draftID As String = NewDraftID()
-        Upload(draftID, "a.txt", {65})
+        Upload(draftID, "a+1.txt", {65})
         Upload(draftID, "b.txt", {66})
         Dim list As String = Regex.Unescape(Client.Get("ListAttachments.aspx?O=Compose&Folder=%2fDrafts&Message=" & draftID).Body)
-        Assert.Contains("ServerRemoveAttachment('a.txt')", list)
+        Assert.Contains("ServerRemoveAttachment('a+1.txt')", list)
         Assert.Contains("ServerRemoveAttachment('b.txt')", list)
-        Dim answer As Site.Answer = Client.Post("ListAttachments.aspx?Mode=Compose&ID=" & draftID & "&Folder=%2fDrafts", New Dictionary(Of String, String) From {
-            {"Command", "REMOVE-ATTACHMENT"}, {"Filename", "a.txt"}, {"FileCount", "1"}, {"MessageID", draftID}, {"Folder", "/Drafts"}, {"Attachment", "a.txt"}})
-        Assert.Equal("[""REMOVE-ATTACHMENT"",""a.txt"",""OK"",""""]", answer.Body)
+        ' the page's command as mestate posts it: the Data part keeps the name as it is but for "&"
+        Dim command As String = "Command=REMOVE-ATTACHMENT&Filename=a%2B1.txt&FileCount=1&MessageID=" & draftID & "&Folder=%2FDrafts&Attachment=a+1.txt&ME_VALIDATIONTOKEN=" & Client.Token
+        Dim answer As New Site.Answer(Client.Client.PostAsync(Site.Pages & "ListAttachments.aspx?Mode=Compose&ID=" & draftID & "&Folder=%2fDrafts", New StringContent(command, Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result)
+        Assert.Equal("[""REMOVE-ATTACHMENT"",""a+1.txt"",""OK"",""""]", answer.Body)
         list = Client.Get("ListAttachments.aspx?O=Compose&Folder=%2fDrafts&Message=" & draftID).Body
-        Assert.DoesNotContain("a.txt", list)
+        Assert.DoesNotContain("a+1.txt", list)
         Assert.Contains("b.txt", list)
     End Sub
 

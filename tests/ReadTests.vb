@@ -16,7 +16,12 @@ Public Class ReadTests
 
     Private Shared ReadOnly Plain As String = String.Join(vbLf, {
         "From: bob@example.org", "To: alice@example.com", "Subject: Text only", "Date: Tue, 15 Dec 2026 09:30:00 +0000",
-        "Content-Type: text/plain; charset=iso-8859-1", "Content-Transfer-Encoding: 8bit", "", "Line one <tag>", "see http://example.org/a", ""})
+        "Content-Type: text/plain; charset=iso-8859-1", "Content-Transfer-Encoding: 8bit", "", "Line one <tag>", "see http://example.org/a", "and <http://example.org/b>", ""})
+
+    ' the text part in one charset, the HTML part shown in another
+    Private Shared ReadOnly Mixed As String = String.Join(vbLf, {
+        "From: bob@example.org", "To: alice@example.com", "Subject: Mixed", "MIME-Version: 1.0", "Content-Type: multipart/alternative; boundary=""b""", "",
+        "--b", "Content-Type: text/plain; charset=us-ascii", "", "Cafe", "--b", "Content-Type: text/html; charset=utf-8", "", "<p>Café €</p>", "--b--", ""})
 
     Private ReadOnly Client As New Site()
 
@@ -53,17 +58,24 @@ Public Class ReadTests
         Dim page As String = Client.PostBack("Read.aspx?ID=" & first & "&Folder=/Inbox", New Dictionary(Of String, String) From {{"__EVENTTARGET", "dlCharSet"}, {"dlCharSet", "windows-1252"}}).Body
         Assert.Contains("<option selected=""selected"" value=""windows-1252"">", page)
         Assert.Contains("&Charset=windows-1252", page)
-        page = Client.PostBack("Read.aspx?ID=" & first & "&Folder=/Inbox", New Dictionary(Of String, String) From {{"__EVENTTARGET", "PreviewForm"}, {"hCurMsgID", second}}).Body
+        ' the next message is shown in its own charset, not in the one the list holds for this one
+        page = Client.PostBack("Read.aspx?ID=" & first & "&Folder=/Inbox", New Dictionary(Of String, String) From {{"__EVENTTARGET", "PreviewForm"}, {"hCurMsgID", second}, {"dlCharSet", "iso-8859-1"}}).Body
         Assert.Contains("id=""tdPreviewSubject"">Caf&#233; report<", page)
+        Assert.Contains("&Charset=utf-8", page)
+        Dim mixedID As String = Site.Put("Inbox", Mixed)
+        Dim bodyURL As String = Regex.Unescape(Regex.Match(Client.Get("Read.aspx?ID=" & mixedID & "&Folder=/Inbox").Body, "MsgBody\.aspx\?[^""\s]*").Value)
+        Assert.Contains("<p>Café €</p>", Client.Get(bodyURL).Body)
     End Sub
 
     <Fact>
     Public Sub DeleteMovesToDeletedItemsThenRemoves()
         Dim id As String = Site.Put("Inbox", Plain)
-        Client.Get("read.aspx?Cmd=Delete&ID=" & id & "&Folder=/Inbox")
+        Assert.Equal(HttpStatusCode.Forbidden, Client.Get("read.aspx?Cmd=Delete&ID=" & id & "&Folder=/Inbox").Status)
+        Assert.True(File.Exists(Path.Combine(Site.Folder("Inbox"), id)))
+        Client.Get("read.aspx?Cmd=Delete&ID=" & id & "&Folder=/Inbox&ME_VALIDATIONTOKEN=" & Client.Token)
         Assert.False(File.Exists(Path.Combine(Site.Folder("Inbox"), id)))
         Assert.True(File.Exists(Path.Combine(Site.Folder("Deleted Items"), id)))
-        Client.Get("read.aspx?Cmd=Delete&ID=" & id & "&Folder=" & Uri.EscapeDataString("/Deleted Items"))
+        Client.Get("read.aspx?Cmd=Delete&ID=" & id & "&Folder=" & Uri.EscapeDataString("/Deleted Items") & "&ME_VALIDATIONTOKEN=" & Client.Token)
         Assert.False(File.Exists(Path.Combine(Site.Folder("Deleted Items"), id)))
     End Sub
 
@@ -95,6 +107,7 @@ Public Class ReadTests
         Dim page As String = Client.Get("MsgBody.aspx?ID=" & id & "&Folder=/Inbox").Body
         Assert.Contains("Line one &lt;tag&gt;<br />", page)
         Assert.Contains("<a href=""http://example.org/a"" target=""_blank"">http://example.org/a</a>", page)
+        Assert.Contains("&lt;<a href=""http://example.org/b"" target=""_blank"">http://example.org/b</a>&gt;", page)
         Assert.DoesNotContain("ytplayer_setPlaylist(", page)
     End Sub
 
@@ -140,6 +153,9 @@ Public Class ReadTests
             Assert.Equal("some notes", New StreamReader(zip.GetEntry("notes.txt").Open()).ReadToEnd().Trim())
         End Using
         Assert.Equal(HttpStatusCode.NotFound, Client.Get("GetAttachment.aspx?MessageID=" & id & "&Folder=/Inbox&Attachment=none.txt").Status)
+        ' a file sent without a name
+        Dim nameless As String = Site.Put("Inbox", Rich.Replace("Content-Disposition: attachment; filename=""notes.txt""", "Content-Disposition: attachment").Replace("; name=""notes.txt""", ""))
+        Assert.Equal("some notes", Client.Get("GetAttachment.aspx?MessageID=" & nameless & "&Folder=/Inbox&Attachment=").Body.Trim())
     End Sub
 
     <Fact>

@@ -28,12 +28,13 @@ Public Class SiteTests
     End Sub
 
     <Fact>
-    Public Sub PostWithoutTheTokenIsRefused()
+    Public Sub ActionWithoutTheTokenIsRefused()
         Dim client As New Site()
         Dim fields As New Dictionary(Of String, String) From {{"txtMsgTo", "bob@example.org"}, {"txtMsgBody", "x"}}
         Assert.Equal(HttpStatusCode.Forbidden, client.Post("Compose.aspx?FormAction=Send", fields, False).Status)
         fields("ME_VALIDATIONTOKEN") = "not-the-token"
         Assert.Equal(HttpStatusCode.Forbidden, client.Post("Compose.aspx?FormAction=Send", fields, False).Status)
+        Assert.Equal(HttpStatusCode.Forbidden, client.Get("Compose.aspx?FormAction=Send&txtMsgTo=bob@example.org&txtMsgBody=x").Status)
     End Sub
 
     <Fact>

@@ -62,7 +62,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
         End Property
 
         Protected Overrides Sub OnPreInit(ByVal e As EventArgs)
-            If Request.HttpMethod = "POST" AndAlso (Session("ME_VALIDATIONTOKEN") Is Nothing OrElse GetRequestItem("ME_VALIDATIONTOKEN") <> CStr(Session("ME_VALIDATIONTOKEN"))) Then
+            If (Request.HttpMethod = "POST" OrElse GetRequestItem("Cmd") <> "" OrElse GetRequestItem("FormAction") <> "") AndAlso (Session("ME_VALIDATIONTOKEN") Is Nothing OrElse GetRequestItem("ME_VALIDATIONTOKEN") <> CStr(Session("ME_VALIDATIONTOKEN"))) Then
                 Response.StatusCode = 403
                 Response.End()
             End If
@@ -136,7 +136,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
         End Function
 
         Protected Function FolderPath(ByVal folder As String) As String
-            Return Path.Combine(MailboxPath(), folder.Trim("/"c).Replace("/"c, Path.DirectorySeparatorChar))
+            Return Path.Combine(MailboxPath(), String.Join(Path.DirectorySeparatorChar, folder.Split("/"c, "\"c).Where(Function(s) s <> "" AndAlso s <> "." AndAlso s <> "..")))
         End Function
 
         Protected Function MessagePath(ByVal id As String, ByVal folder As String) As String
@@ -234,7 +234,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 Dim textPart As TextPart = parts.FirstOrDefault(Function(p) p.IsPlain)
                 If textPart Is Nothing Then Return ""
                 Dim text As String = Server.HtmlEncode(If(charset = "", textPart.Text, textPart.GetText(charset)))
-                text = Regex.Replace(text, "(https?://[^\s<]+)", "<a href=""$1"" target=""_blank"">$1</a>")
+                text = Regex.Replace(text, "(https?://(?:(?!&(?:lt|gt|quot);)[^\s<])+)", "<a href=""$1"" target=""_blank"">$1</a>")
                 Return text.Replace(vbCrLf, vbLf).Replace(vbLf, "<br />" & vbCrLf)
             End If
             Dim html As String = If(charset = "", htmlPart.Text, htmlPart.GetText(charset))

@@ -144,7 +144,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 txtMsgTo.Text = toList.ToString()
                 If mode = "ReplyAll" Then txtMsgCc.Text = New InternetAddressList(original.Cc.Mailboxes.Where(Function(m) Not String.Equals(m.Address, me1, StringComparison.OrdinalIgnoreCase))).ToString()
             End If
-            Dim text As String = If(original.TextBody, Regex.Replace(If(original.HtmlBody, ""), "<[^>]*>", ""))
+            Dim text As String = If(original.TextBody, HttpUtility.HtmlDecode(Regex.Replace(If(original.HtmlBody, ""), "<(head|style|script)\b[^>]*>.*?</\1\s*>|<(br|/p|/div)\b[^>]*>|<[^>]*>", Function(m) If(m.Groups(2).Success, vbLf, ""), RegexOptions.IgnoreCase Or RegexOptions.Singleline)))
             txtMsgBody.Text = vbCrLf & vbCrLf & "-----Original Message-----" & vbCrLf &
                 "From: " & original.From.ToString() & vbCrLf & "Sent: " & original.Date.LocalDateTime.ToString() & vbCrLf &
                 "To: " & original.To.ToString() & vbCrLf & If(original.Cc.Count > 0, "Cc: " & original.Cc.ToString() & vbCrLf, "") &

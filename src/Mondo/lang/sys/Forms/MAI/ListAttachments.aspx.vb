@@ -23,7 +23,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Dim command As String = ParseRequestArgument("Command", ArgumentShape.Any, "")
             If command = "REMOVE-ATTACHMENT" Then
                 Dim draft As MimeMessage = LoadDraft(gMessageID)
-                Dim name As String = ParseRequestArgument("Attachment", ArgumentShape.Any, "")
+                Dim name As String = ParseRequestArgument("Filename", ArgumentShape.Any, "")
                 SaveDraftFiles(gMessageID, draft, AttachmentsOf(draft).Where(Function(p) p.FileName <> name))
                 AnswerAndEnd("application/json", "[""" & EscapeJS(command) & """,""" & EscapeJS(name) & """,""OK"",""""]")
             End If

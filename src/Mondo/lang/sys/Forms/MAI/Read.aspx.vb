@@ -52,8 +52,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
             bIsNewWindow = ParseRequestArgument("NewWindow", ArgumentShape.State, "") = "1"
             mbBlockImages = BlockImagesArgument()
             If IsPostBack Then
-                If hCurMsgID.Value <> "" Then MessageID = hCurMsgID.Value
-                mCharset = dlCharSet.SelectedValue
+                If hCurMsgID.Value <> "" Then MessageID = hCurMsgID.Value Else mCharset = dlCharSet.SelectedValue
             End If
             If ParseRequestArgument("Cmd", ArgumentShape.State, "") = "Delete" AndAlso Not IsPostBack Then
                 Dim ids As List(Of String) = Directory.GetFiles(FolderPath(RelativeFolderPath)).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal).ToList()
@@ -91,7 +90,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
             End If
             bShowCalHeader = message.BodyParts.Any(Function(p) p.ContentType.IsMimeType("text", "calendar"))
             If mCharset = "" Then
-                Dim textPart As TextPart = message.BodyParts.OfType(Of TextPart)().FirstOrDefault()
+                Dim textPart As TextPart = message.BodyParts.OfType(Of TextPart)().Where(Function(p) Not p.IsAttachment).OrderBy(Function(p) If(p.IsHtml, 0, If(p.IsPlain, 1, 2))).FirstOrDefault()
                 mCharset = If(If(textPart Is Nothing, Nothing, textPart.ContentType.Charset), "utf-8").ToLowerInvariant()
             End If
             dlCharSet.Items.Clear()
