@@ -20,7 +20,7 @@ Public Class ComposeTests
 
     Private Function Send(ByVal draftID As String, ByVal recipientTo As String, Optional ByVal cc As String = "") As Site.Answer
         Return Client.Post("Compose.aspx?FormAction=Send&ID=" & draftID & "&Folder=/Drafts", New Dictionary(Of String, String) From {
-            {"txtMsgTo", recipientTo}, {"txtMsgCc", cc}, {"txtMsgBcc", ""}, {"txtMsgSubject", "Report"}, {"txtMsgBody", "The report." & vbCrLf}, {"ddlPriority", "High"}})
+            {"txtMsgTo", recipientTo}, {"txtMsgCc", cc}, {"txtMsgBcc", ""}, {"txtMsgSubject", "Report"}, {"txtMsgBody", "The café report." & vbCrLf}, {"ddlPriority", "High"}})
     End Function
 
     ''' <summary>The value of a text box or text area of the page.</summary>
@@ -52,7 +52,11 @@ Public Class ComposeTests
         Assert.Equal({"bob@example.org", "zoe@example.org"}, message.To.Mailboxes.Select(Function(m) m.Address).ToArray())
         Assert.Equal("yves@example.org", message.Cc.Mailboxes.Single().Address)
         Assert.Equal("Report", message.Subject)
-        Assert.Equal("The report.", message.TextBody.Trim())
+        Assert.Equal("The café report.", message.TextBody.Trim())
+        ' an Internet message: 7-bit, lines ending in CRLF
+        Dim raw As Byte() = File.ReadAllBytes(picked)
+        Assert.True(raw.All(Function(b) b < 128))
+        Assert.DoesNotMatch("[^\r]\n", Text.Encoding.ASCII.GetString(raw))
         Assert.Equal(MimeKit.MessagePriority.Urgent, message.Priority)
         Assert.Equal("data.bin", message.Attachments.OfType(Of MimeKit.MimePart)().Single().FileName)
         Assert.False(File.Exists(Path.Combine(Site.Folder("Drafts"), draftID)))

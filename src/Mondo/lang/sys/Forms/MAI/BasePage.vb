@@ -9,6 +9,9 @@ Namespace CylaTia.Clients.WebMail.Mondo
         Public Const DeletedFolder As String = "/Deleted Items"
         Public Const ContactsFolder As String = "/Contacts"
 
+        ''' <summary>Messages are written with RFC 822 line ends (CRLF) on every platform.</summary>
+        Protected Shared ReadOnly MessageFormat As New FormatOptions() With {.NewLineFormat = NewLineFormat.Dos}
+
         Private mWriter As HtmlTextWriter
         Private mWindowTitle As String = ""
 
@@ -164,7 +167,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
         Protected Function SaveMessage(ByVal message As MimeMessage, ByVal folder As String, Optional ByVal id As String = "") As String
             If id = "" Then id = NewMessageID()
             Directory.CreateDirectory(FolderPath(folder))
-            message.WriteTo(MessagePath(id, folder))
+            message.WriteTo(MessageFormat, MessagePath(id, folder))
             Return id
         End Function
 

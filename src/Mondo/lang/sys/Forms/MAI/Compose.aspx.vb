@@ -178,8 +178,9 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Dim recipients As List(Of MailboxAddress) = message.GetRecipients().ToList()
             If recipients.Count = 0 Then Return
             message.Date = DateTimeOffset.Now
+            message.Prepare(EncodingConstraint.SevenBit)
             Directory.CreateDirectory(AppSetting("PickupFolder", ""))
-            message.WriteTo(Path.Combine(AppSetting("PickupFolder", ""), NewMessageID()))
+            message.WriteTo(MessageFormat, Path.Combine(AppSetting("PickupFolder", ""), NewMessageID()))
             Dim sentID As String = SaveMessage(message, SentFolder)
             If File.Exists(MessagePath(MessageID, DraftsFolder)) Then File.Delete(MessagePath(MessageID, DraftsFolder))
             gPageMode = "Sent"
