@@ -89,15 +89,17 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 DispositionNotificationTo = String.Join(", ", receiptList.Mailboxes.Select(Function(m) m.Address))
             End If
             bShowCalHeader = message.BodyParts.Any(Function(p) p.ContentType.IsMimeType("text", "calendar"))
-            If mCharset = "" Then
+            ' the list shows the chosen charset, else the one of the text shown; only a chosen one is forced on the body
+            Dim listCharset As String = mCharset
+            If listCharset = "" Then
                 Dim textPart As TextPart = message.BodyParts.OfType(Of TextPart)().Where(Function(p) Not p.IsAttachment).OrderBy(Function(p) If(p.IsHtml, 0, If(p.IsPlain, 1, 2))).FirstOrDefault()
-                mCharset = If(If(textPart Is Nothing, Nothing, textPart.ContentType.Charset), "utf-8").ToLowerInvariant()
+                listCharset = If(If(textPart Is Nothing, Nothing, textPart.ContentType.Charset), "utf-8").ToLowerInvariant()
             End If
             dlCharSet.Items.Clear()
-            For Each charset As String In Charsets.Union({mCharset})
+            For Each charset As String In Charsets.Union({listCharset})
                 dlCharSet.Items.Add(charset)
             Next
-            dlCharSet.SelectedValue = mCharset
+            dlCharSet.SelectedValue = listCharset
             hCurMsgID.Value = ""
             gPostbackEventRef = ClientScript.GetPostBackEventReference(PreviewForm, "")
         End Sub
