@@ -156,6 +156,11 @@ Public Class ReadTests
         ' a file sent without a name
         Dim nameless As String = Site.Put("Inbox", Rich.Replace("Content-Disposition: attachment; filename=""notes.txt""", "Content-Disposition: attachment").Replace("; name=""notes.txt""", ""))
         Assert.Equal("some notes", Client.Get("GetAttachment.aspx?MessageID=" & nameless & "&Folder=/Inbox&Attachment=").Body.Trim())
+        ' an attached message is a file too, named after its subject
+        Dim forwarded As String = Site.Put("Inbox", Rich.Replace("Content-Type: text/plain; name=""notes.txt""" & vbLf & "Content-Disposition: attachment; filename=""notes.txt""" & vbLf & vbLf & "some notes",
+            "Content-Type: message/rfc822" & vbLf & "Content-Disposition: attachment" & vbLf & vbLf & "From: dan@example.org" & vbLf & "Subject: Minutes" & vbLf & vbLf & "The minutes."))
+        Assert.Contains(">Minutes.eml</a></div><div class=""type"">message/rfc822</div>", Regex.Unescape(Client.Get("ListAttachments.aspx?O=Read&Folder=%2fInbox&Message=" & forwarded).Body))
+        Assert.EndsWith("The minutes.", Client.Get("GetAttachment.aspx?MessageID=" & forwarded & "&Folder=/Inbox&Attachment=Minutes.eml").Body.Trim())
     End Sub
 
     <Fact>

@@ -215,8 +215,17 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Return String.Join(separator, list.Select(Function(a) Server.HtmlEncode(If(TypeOf a Is MailboxAddress AndAlso Not String.IsNullOrEmpty(a.Name), a.Name & " <" & CType(a, MailboxAddress).Address & ">", a.ToString()))))
         End Function
 
+        ''' <summary>The message's files; an attached message is one file (message/rfc822, named after its subject
+        ''' when it has no name).</summary>
         Protected Shared Function AttachmentsOf(ByVal message As MimeMessage) As List(Of MimePart)
-            Return message.Attachments.OfType(Of MimePart)().ToList()
+            Return message.Attachments.Select(Function(entity)
+                                                  Dim attached As MessagePart = TryCast(entity, MessagePart)
+                                                  If attached Is Nothing Then Return TryCast(entity, MimePart)
+                                                  Dim content As New MemoryStream()
+                                                  attached.Message.WriteTo(MessageFormat, content)
+                                                  content.Position = 0
+                                                  Return New MimePart(entity.ContentType) With {.Content = New MimeContent(content), .ContentDisposition = entity.ContentDisposition, .FileName = If(entity.ContentDisposition.FileName, If(attached.Message.Subject, "message") & ".eml")}
+                                              End Function).Where(Function(p) p IsNot Nothing).ToList()
         End Function
 
         Protected Function AttachmentURL(ByVal id As String, ByVal folder As String, ByVal part As MimePart) As String
