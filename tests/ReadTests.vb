@@ -153,9 +153,10 @@ Public Class ReadTests
             Assert.Equal("some notes", New StreamReader(zip.GetEntry("notes.txt").Open()).ReadToEnd().Trim())
         End Using
         Assert.Equal(HttpStatusCode.NotFound, Client.Get("GetAttachment.aspx?MessageID=" & id & "&Folder=/Inbox&Attachment=none.txt").Status)
-        ' a file sent without a name
+        ' a file sent without a name is listed and sent as "attachment"
         Dim nameless As String = Site.Put("Inbox", Rich.Replace("Content-Disposition: attachment; filename=""notes.txt""", "Content-Disposition: attachment").Replace("; name=""notes.txt""", ""))
-        Assert.Equal("some notes", Client.Get("GetAttachment.aspx?MessageID=" & nameless & "&Folder=/Inbox&Attachment=").Body.Trim())
+        Assert.Contains("&amp;Attachment=attachment"" target=""_blank"">attachment</a>", Regex.Unescape(Client.Get("ListAttachments.aspx?O=Read&Folder=%2fInbox&Message=" & nameless).Body))
+        Assert.Equal("some notes", Client.Get("GetAttachment.aspx?MessageID=" & nameless & "&Folder=/Inbox&Attachment=attachment").Body.Trim())
         ' an attached message is a file too, named after its subject
         Dim forwarded As String = Site.Put("Inbox", Rich.Replace("Content-Type: text/plain; name=""notes.txt""" & vbLf & "Content-Disposition: attachment; filename=""notes.txt""" & vbLf & vbLf & "some notes",
             "Content-Type: message/rfc822" & vbLf & "Content-Disposition: attachment" & vbLf & vbLf & "From: dan@example.org" & vbLf & "Subject: Minutes" & vbLf & vbLf & "The minutes."))

@@ -215,12 +215,16 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Return String.Join(separator, list.Select(Function(a) Server.HtmlEncode(If(TypeOf a Is MailboxAddress AndAlso Not String.IsNullOrEmpty(a.Name), a.Name & " <" & CType(a, MailboxAddress).Address & ">", a.ToString()))))
         End Function
 
-        ''' <summary>The message's files; an attached message is one file (message/rfc822, named after its subject
-        ''' when it has no name).</summary>
+        ''' <summary>The message's files, each with a name ("attachment" when it was sent without one); an attached
+        ''' message is one file (message/rfc822, named after its subject when it has no name).</summary>
         Protected Shared Function AttachmentsOf(ByVal message As MimeMessage) As List(Of MimePart)
             Return message.Attachments.Select(Function(entity)
                                                   Dim attached As MessagePart = TryCast(entity, MessagePart)
-                                                  If attached Is Nothing Then Return TryCast(entity, MimePart)
+                                                  If attached Is Nothing Then
+                                                      Dim file As MimePart = TryCast(entity, MimePart)
+                                                      If file IsNot Nothing AndAlso file.FileName Is Nothing Then file.FileName = "attachment"
+                                                      Return file
+                                                  End If
                                                   Dim content As New MemoryStream()
                                                   attached.Message.WriteTo(MessageFormat, content)
                                                   content.Position = 0

@@ -27,7 +27,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 End Using
             Else
                 Response.ContentType = files(0).ContentType.MimeType
-                Response.AddHeader("Content-Disposition", "attachment; filename=""" & If(files(0).FileName, "attachment").Replace("""", "") & """")
+                Response.AddHeader("Content-Disposition", "attachment; filename=""" & files(0).FileName.Replace("""", "") & """")
                 files(0).Content.DecodeTo(Response.OutputStream)
             End If
             Response.End()
