@@ -241,19 +241,23 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Return String.Concat(AttachmentsOf(message).Where(Function(p) p.ContentType.MediaType = "image").Select(Function(p) "<img src=""" & Server.HtmlEncode(AttachmentURL(id, folder, p)) & """ alt=""" & Server.HtmlEncode(p.FileName) & """ /><br />"))
         End Function
 
+        ''' <summary>The text part the body shows: the first HTML part, else the first plain one (Nothing when none).</summary>
+        Protected Shared Function ShownTextPart(ByVal message As MimeMessage) As TextPart
+            Dim parts As List(Of TextPart) = message.BodyParts.OfType(Of TextPart)().Where(Function(p) Not p.IsAttachment).ToList()
+            Return If(parts.FirstOrDefault(Function(p) p.IsHtml), parts.FirstOrDefault(Function(p) p.IsPlain))
+        End Function
+
         ''' <summary>The body as HTML: the HTML part, or the text part encoded with line breaks and links.
         ''' Remote images are removed when blocked; cid: sources point at GetContent.aspx.</summary>
         Protected Function MessageBodyHtml(ByVal message As MimeMessage, ByVal id As String, ByVal folder As String, ByVal blockImages As Boolean, Optional ByVal charset As String = "") As String
-            Dim parts As List(Of TextPart) = message.BodyParts.OfType(Of TextPart)().Where(Function(p) Not p.IsAttachment).ToList()
-            Dim htmlPart As TextPart = parts.FirstOrDefault(Function(p) p.IsHtml)
-            If htmlPart Is Nothing Then
-                Dim textPart As TextPart = parts.FirstOrDefault(Function(p) p.IsPlain)
-                If textPart Is Nothing Then Return ""
-                Dim text As String = Server.HtmlEncode(If(charset = "", textPart.Text, textPart.GetText(charset)))
+            Dim shown As TextPart = ShownTextPart(message)
+            If shown Is Nothing Then Return ""
+            Dim html As String = If(charset = "", shown.Text, shown.GetText(charset))
+            If Not shown.IsHtml Then
+                Dim text As String = Server.HtmlEncode(html)
                 text = Regex.Replace(text, "(https?://(?:(?!&(?:lt|gt|quot);)[^\s<])+)", "<a href=""$1"" target=""_blank"">$1</a>")
                 Return text.Replace(vbCrLf, vbLf).Replace(vbLf, "<br />" & vbCrLf)
             End If
-            Dim html As String = If(charset = "", htmlPart.Text, htmlPart.GetText(charset))
             Dim body As Match = Regex.Match(html, "<body[^>]*>(.*)</body>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             If body.Success Then html = body.Groups(1).Value
             If blockImages Then html = Regex.Replace(html, "<img[^>]*\ssrc\s*=\s*[""']?https?:[^>]*>", "", RegexOptions.IgnoreCase)

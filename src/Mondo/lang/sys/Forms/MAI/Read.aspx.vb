@@ -92,7 +92,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
             ' the list shows the chosen charset, else the one of the text shown; only a chosen one is forced on the body
             Dim listCharset As String = mCharset
             If listCharset = "" Then
-                Dim textPart As TextPart = message.BodyParts.OfType(Of TextPart)().Where(Function(p) Not p.IsAttachment).OrderBy(Function(p) If(p.IsHtml, 0, If(p.IsPlain, 1, 2))).FirstOrDefault()
+                Dim textPart As TextPart = ShownTextPart(message)
                 listCharset = If(If(textPart Is Nothing, Nothing, textPart.ContentType.Charset), "utf-8").ToLowerInvariant()
             End If
             dlCharSet.Items.Clear()
