@@ -1,7 +1,6 @@
 Option Strict On
 Option Explicit On
 
-Imports CylaTia.Clients.WebMail.Mondo
 
 Namespace ASP
 Partial Public Class mondo_lang_sys_forms_mai_addrecipientsresult_aspx

@@ -30,7 +30,7 @@ Partial Public Class mondo_lang_sys_forms_mai_addrecipientsresult_aspx
     '''</summary>
     Protected Overrides ReadOnly Property SupportAutoEvents() As Boolean
         Get
-            Return CType(false,Boolean)
+            Return False
         End Get
     End Property
 

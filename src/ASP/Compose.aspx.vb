@@ -119,7 +119,7 @@ Public Class mondo_lang_sys_forms_mai_compose_aspx
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "ddlMsgFrom"
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("Style", "width:50%")
-        ctrl.TabIndex = CType(1, Short)
+        ctrl.TabIndex = 1
         Return ctrl
     End Function
 
@@ -190,7 +190,7 @@ Public Class mondo_lang_sys_forms_mai_compose_aspx
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("Style", "display:none")
         ctrl.RapidSpellWebPage = "SpellCheckPopUp.aspx"
         ctrl.TextComponentName = "txtMsgBody"
-        ctrl.TabIndex = CType(11, Short)
+        ctrl.TabIndex = 11
         ctrl.FinishedListener = "SpellcheckDone"
         Return ctrl
     End Function
@@ -203,7 +203,7 @@ Public Class mondo_lang_sys_forms_mai_compose_aspx
         ctrl.ID = "txtMsgBody"
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("style", "width:100%;height:300px;")
         ctrl.TextMode = Global.System.Web.UI.WebControls.TextBoxMode.MultiLine
-        ctrl.TabIndex = CType(12, Short)
+        ctrl.TabIndex = 12
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("onChange", "NotifyTextChanged();")
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("onKeyPress", "NotifyTextChanged();")
         CType(ctrl, Global.System.Web.UI.IAttributeAccessor).SetAttribute("onKeyDown", "HandleKeyDown();")

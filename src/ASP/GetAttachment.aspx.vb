@@ -27,7 +27,7 @@ Public Class mondo_lang_sys_forms_mai_getattachment_aspx
     '''</summary>
     Protected Overrides ReadOnly Property SupportAutoEvents() As Boolean
         Get
-            Return CType(false,Boolean)
+            Return False
         End Get
     End Property
 

@@ -1,5 +1,3 @@
-Imports System.Web.Security
-
 Namespace ASP
 Partial Class mondo_lang_sys_forms_mai_getcontent_aspx
         Inherits CylaTia.Clients.WebMail.Mondo.GetContent

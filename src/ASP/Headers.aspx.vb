@@ -144,7 +144,7 @@ Public Class mondo_lang_sys_forms_mai_headers_aspx
         __w.Write(vbCrLf & vbTab & vbTab)
         parameterContainer.Controls(2).RenderControl(__w)
         __w.Write(vbCrLf & vbTab & vbTab & vbCrLf & vbTab & vbTab)
-        If Len(CStr(sCharset)) > 0 Then
+        If Len(sCharset) > 0 Then
             __w.Write(vbCrLf & vbTab & vbTab & "<meta http-equiv=""Content-Type"" content=""text/html; charset=")
             __w.Write(sCharset)
             __w.Write(""">" & vbCrLf & vbTab & vbTab)

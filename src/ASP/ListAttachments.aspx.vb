@@ -31,7 +31,7 @@ Public Class mondo_lang_sys_forms_mai_listattachments_aspx
     '''</summary>
     Protected Overrides ReadOnly Property SupportAutoEvents() As Boolean
         Get
-            Return CType(false,Boolean)
+            Return False
         End Get
     End Property
 

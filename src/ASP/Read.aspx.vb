@@ -44,7 +44,7 @@ Public Class mondo_lang_sys_forms_mai_read_aspx
     '''</summary>
     Protected Overrides ReadOnly Property SupportAutoEvents() As Boolean
         Get
-            Return CType(false,Boolean)
+            Return False
         End Get
     End Property
 

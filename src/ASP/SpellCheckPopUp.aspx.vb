@@ -29,7 +29,7 @@ Partial Public Class mondo_lang_sys_forms_mai_spellcheckpopup_aspx
     '''</summary>
     Protected Overrides ReadOnly Property SupportAutoEvents() As Boolean
         Get
-            Return CType(false,Boolean)
+            Return False
         End Get
     End Property
 
