@@ -138,11 +138,11 @@ Namespace CylaTia.Clients.WebMail.Mondo
             Dim subject As String = If(original.Subject, "")
             txtMsgSubject.Text = If(subject.StartsWith(prefix.Trim(), StringComparison.OrdinalIgnoreCase), subject, prefix & subject)
             If mode <> "Forward" Then
-                Dim me1 As String = MailboxEmail()
+                Dim ownAddress As String = MailboxEmail()
                 Dim toList As New InternetAddressList(If(original.ReplyTo.Count > 0, original.ReplyTo, original.From))
-                If mode = "ReplyAll" Then toList.AddRange(original.To.Mailboxes.Where(Function(m) Not String.Equals(m.Address, me1, StringComparison.OrdinalIgnoreCase)))
+                If mode = "ReplyAll" Then toList.AddRange(original.To.Mailboxes.Where(Function(m) Not String.Equals(m.Address, ownAddress, StringComparison.OrdinalIgnoreCase)))
                 txtMsgTo.Text = toList.ToString()
-                If mode = "ReplyAll" Then txtMsgCc.Text = New InternetAddressList(original.Cc.Mailboxes.Where(Function(m) Not String.Equals(m.Address, me1, StringComparison.OrdinalIgnoreCase))).ToString()
+                If mode = "ReplyAll" Then txtMsgCc.Text = New InternetAddressList(original.Cc.Mailboxes.Where(Function(m) Not String.Equals(m.Address, ownAddress, StringComparison.OrdinalIgnoreCase))).ToString()
             End If
             Dim text As String = If(original.TextBody, HttpUtility.HtmlDecode(Regex.Replace(If(original.HtmlBody, ""), "<(head|style|script)\b[^>]*>.*?</\1\s*>|<(br|/p|/div)\b[^>]*>|<[^>]*>", Function(m) If(m.Groups(2).Success, vbLf, ""), RegexOptions.IgnoreCase Or RegexOptions.Singleline)))
             txtMsgBody.Text = vbCrLf & vbCrLf & "-----Original Message-----" & vbCrLf &

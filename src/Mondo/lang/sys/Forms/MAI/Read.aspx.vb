@@ -66,10 +66,10 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 MessageID = nextID
             End If
             Dim message As MimeMessage = LoadMessage(MessageID, RelativeFolderPath, mCharset)
-            Dim sender1 As MailboxAddress = message.From.Mailboxes.FirstOrDefault()
-            If sender1 IsNot Nothing Then
-                UnencodedFromEmail = sender1.Address
-                UnencodedFromAlias = If(sender1.Name, "")
+            Dim fromMailbox As MailboxAddress = message.From.Mailboxes.FirstOrDefault()
+            If fromMailbox IsNot Nothing Then
+                UnencodedFromEmail = fromMailbox.Address
+                UnencodedFromAlias = If(fromMailbox.Name, "")
             End If
             FromEmail = UnencodedFromEmail
             ToRecipients = FormatAddresses(message.To)
