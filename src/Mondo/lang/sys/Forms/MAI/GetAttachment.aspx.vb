@@ -18,7 +18,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 Using buffer As New MemoryStream()
                     Using zip As New System.IO.Compression.ZipArchive(buffer, System.IO.Compression.ZipArchiveMode.Create, True)
                         For Each part As MimePart In files
-                            Using entry As Stream = zip.CreateEntry(If(part.FileName, "attachment")).Open()
+                            Using entry As Stream = zip.CreateEntry(part.FileName).Open()
                                 part.Content.DecodeTo(entry)
                             End Using
                         Next
