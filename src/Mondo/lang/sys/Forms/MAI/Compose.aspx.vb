@@ -150,9 +150,10 @@ Namespace CylaTia.Clients.WebMail.Mondo
                 "To: " & original.To.ToString() & vbCrLf & If(original.Cc.Count > 0, "Cc: " & original.Cc.ToString() & vbCrLf, "") &
                 "Subject: " & subject & vbCrLf & vbCrLf &
                 String.Join(vbCrLf, text.Replace(vbCrLf, vbLf).Split(ChrW(10)).Select(Function(line) "> " & line))
-            If mode = "Forward" AndAlso AttachmentsOf(original).Count > 0 Then
+            Dim forwarded As List(Of MimePart) = If(mode = "Forward", AttachmentsOf(original), New List(Of MimePart))
+            If forwarded.Count > 0 Then
                 Dim draft As MimeMessage = LoadDraft(MessageID)
-                SetBody(draft, txtMsgBody.Text, False, AttachmentsOf(draft).Concat(AttachmentsOf(original)))
+                SetBody(draft, txtMsgBody.Text, False, AttachmentsOf(draft).Concat(forwarded))
                 SaveMessage(draft, DraftsFolder, MessageID)
             End If
         End Sub
