@@ -29,7 +29,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
                     End Try
                 Next
                 Context.Items("AddRecipients.Added") = added
-                Context.Items("AddRecipients.Failed") = failed
+                Context.Items("AddRecipients.NotAdded") = failed
                 Server.Transfer("AddRecipientsResult.aspx", True)
             End If
             For Each recipient As MailboxAddress In unknown

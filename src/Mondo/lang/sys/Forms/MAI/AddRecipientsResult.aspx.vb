@@ -11,7 +11,7 @@ Namespace CylaTia.Clients.WebMail.Mondo
 
         Private Sub Page_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
             For Each list As KeyValuePair(Of PlaceHolder, String) In {New KeyValuePair(Of PlaceHolder, String)(phAdded, "Added"), New KeyValuePair(Of PlaceHolder, String)(phFailed, "NotAdded")}
-                Dim addresses As List(Of String) = If(TryCast(Context.Items("AddRecipients." & If(list.Value = "Added", "Added", "Failed")), List(Of String)), New List(Of String))
+                Dim addresses As List(Of String) = If(TryCast(Context.Items("AddRecipients." & list.Value), List(Of String)), New List(Of String))
                 If addresses.Count = 0 Then Continue For
                 list.Key.Controls.Add(New LiteralControl("<table class=""ui-widget-content""><tr><td class=""ui-widget-header"" colspan=""2"">" & uscToken.GetText("[ME_TXT-" & list.Value & "]", True) & "</td></tr>" &
                     String.Concat(addresses.Select(Function(a) "<tr><td class=""col1""></td><td class=""col2"">" & Server.HtmlEncode(a) & "</td></tr>")) & "</table>"))
